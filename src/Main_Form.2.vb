@@ -65,7 +65,7 @@ Partial Friend Class Main_Form
         Cap_SW_ComboBox.Items.Clear()
         Cap_SW_ComboBox.Items.Add(" Maxim DL")
         Cap_SW_ComboBox.Items.Add("   SkyX")
-        Cap_SW_ComboBox.SelectedItem = 0
+        Cap_SW_ComboBox.SelectedIndex = 0
 
 		List1.Items.Clear()
 		Star_Command.Enabled = False
@@ -84,7 +84,7 @@ Partial Friend Class Main_Form
         'Maxim DL中滤镜名需要设置为Red, Green, Blue, Lum, Ha, OIII, SI，这样颜色才会变化．
         ToolTip1.SetToolTip(Filter_Combo, "Maxim DL/SkyX中滤镜名需要设置为Red, Green, Blue, Lum, Clr, Ha, OIII, SI，这样颜色才会变化．")
 
-        If testmode = True Then
+        If _Debug_Mode = True Then
 			Write_Log("现在是测试模式.")
 			
 		End If

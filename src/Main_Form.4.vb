@@ -3,8 +3,6 @@ Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class Main_Form
 	Inherits System.Windows.Forms.Form
 
-	Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
-	
 	Function ADU(ByRef cam As Object, ByRef exposureTime As Double, ByRef Filter_Renamed As Short, ByRef Property_Renamed As Short, ByRef Exp_Mode As Short) As Object
 		Dim FitsImgFullPath As Object
 		Dim OutputFile As Object

@@ -3,8 +3,6 @@ Option Explicit On
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Module Module1
 
-    Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-    Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
     'INI文件中用于存储最近一次保存的Form标题和Position信息的路径
     Public Sub WriteFormSize2(ByRef AnyForm As System.Windows.Forms.Form, ByRef lpApplicationName As String, ByRef IsUnload As Boolean) '2007-6-28增加一个参数，用于区分是mdiForm自动保存还是手动保存
         Dim ErrorFile As String : Dim Fname As Short
@@ -196,8 +194,6 @@ Module Module1
     Public Const Panel_Num As Short = 6
 
     Public Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
-    Public Declare Function SetWindowPos Lib "user32" (ByVal hwnd As Integer, ByVal hWndInsertAfter As Integer, ByVal X As Integer, ByVal Y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
     Public Declare Function URLDownloadToFile Lib "urlmon" Alias "URLDownloadToFileA" (ByVal pCaller As Integer, ByVal szURL As String, ByVal szFileName As String, ByVal dwReserved As Integer, ByVal lpfnCB As Integer) As Integer
     '为其它软件的接口
     Public StarChart, Utils, RASCOMTheSky, RASCOMTele As Object
