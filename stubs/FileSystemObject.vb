@@ -1,7 +1,5 @@
 ' Stand-in for the Windows scripting runtime's Scripting.FileSystemObject, which is not to be had
 ' here: the called members, doing real file work.
-Imports System.IO
-Imports System.Runtime.InteropServices
 
 <ProgId("Scripting.FileSystemObject")>
 Public Class FileSystemObject
@@ -19,13 +17,14 @@ Public Class FileSystemObject
     End Sub
 
     Public Function CreateTextFile(ByVal FileName As String) As TextStream
-        Return New TextStream(New StreamWriter(FileName, False))
+        Return New TextStream(New StreamWriter(New FileStream(FileName, FileMode.Create, FileAccess.Write, FileShare.ReadWrite)))
     End Function
 
-    ' IOMode 1 reads, 2 writes over the file, 8 appends to it.
+    ' IOMode 1 reads, 2 writes over the file, 8 appends to it. Another stream may write to the
+    ' same file meanwhile, as a log written from within a log call does.
     Public Function OpenTextFile(ByVal FileName As String, Optional ByVal IOMode As Integer = 1) As TextStream
         If IOMode = 1 Then Return New TextStream(New StreamReader(FileName))
-        Return New TextStream(New StreamWriter(FileName, IOMode = 8))
+        Return New TextStream(New StreamWriter(New FileStream(FileName, If(IOMode = 8, FileMode.Append, FileMode.Create), FileAccess.Write, FileShare.ReadWrite)))
     End Function
 
     Public Function GetFile(ByVal FilePath As String) As FileItem

@@ -1,7 +1,5 @@
 ' Stand-ins for the Windows DLL functions that the program calls (kernel32 and user32), which are
 ' not to be had here. Same names and shapes as the Declare lines they replace.
-Imports System.Collections.Generic
-Imports System.IO
 
 Public Module Kernel32
 
