@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Threading
-Imports CCD自动拍摄平场工具
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ' Opens the program's main window on a UI thread of its own, as the program's start does, hands
@@ -31,6 +27,22 @@ Friend Module FormRunner
         UI.Join()
         If Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
     End Sub
+
+    ' Presses the given buttons in turn on the message boxes that the form shows from now on, and
+    ' keeps their texts.
+    Friend Function AnswerMessageBoxes(ByVal ParamArray Answers As DialogResult()) As List(Of String)
+        Dim Texts As New List(Of String)
+        Dim Answered As New HashSet(Of Form)
+        Dim Watcher As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler Watcher.Tick, Sub()
+                                     For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(F) F.GetType().Name = "MessageBoxForm" AndAlso Answered.Add(F)).ToList()
+                                         Texts.Add(CStr(Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)))
+                                         Box.DialogResult = Answers(Math.Min(Texts.Count, Answers.Length) - 1)
+                                     Next
+                                 End Sub
+        Watcher.Start()
+        Return Texts
+    End Function
 
     Friend Function InExeFolder(ByVal Name As String) As String
         Return Path.Combine(ExeFolder, Name)

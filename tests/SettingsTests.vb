@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Drawing
-
 Public Class SettingsTests
 
     Private Shared ReadOnly Fields As String() = {
