@@ -1,11 +1,16 @@
 ' The camera jobs, through the form, with each capture program: 0 MaxIm DL, 1 TheSkyX. The
 ' stand-ins' light adds CCD_FLAT_LIGHT_RATE ADU a second to a bias level of 1000.
 Public Class CameraTests
+    Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "ccd-flats-" & Guid.NewGuid().ToString("N")) & "/"
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Folder, True)
     End Sub
 
     ' Sets the window up for a short run in Folder, with the given light, and connects.
@@ -171,6 +176,30 @@ Public Class CameraTests
                      Assert.Matches("曝光时间有效 0\.2\d*秒", Log(F))
                  End Sub)
         Assert.Single(Saved())
+    End Sub
+
+    ' The ">" button's folder dialog: cancel keeps the path; a chosen folder, with the separator
+    ' the form adds, is where the next run saves its flats. The dialog's tree starts at the desktop.
+    <Fact>
+    Public Sub ChosenFolderIsWhereTheFlatsGo()
+        Dim Chosen As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "ccd-flats-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Chosen)
+        Try
+            WithForm(Sub(F)
+                         Connect(F, 0, 100000)
+                         AnswerFolderDialog(Nothing)
+                         F.Dir_Command.PerformClick()
+                         Assert.Equal(Folder, F.Path_Text.Text)
+                         AnswerFolderDialog(Chosen)
+                         F.Dir_Command.PerformClick()
+                         Assert.Equal(Chosen & "\", F.Path_Text.Text)
+                         F.Star_Command.PerformClick()
+                         Assert.EndsWith("拍摄平场任务完成，请检查照片质量!", Log(F))
+                     End Sub)
+            Assert.Equal(2, Directory.GetFiles(Chosen).Length)
+        Finally
+            Directory.Delete(Chosen, True)
+        End Try
     End Sub
 
 End Class

@@ -44,6 +44,21 @@ Friend Module FormRunner
         Return Texts
     End Function
 
+    ' Picks the given folder in the folder dialog that the form opens from now on and presses OK;
+    ' Nothing presses Cancel.
+    Friend Sub AnswerFolderDialog(ByVal Folder As String)
+        Dim Watcher As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler Watcher.Tick, Sub()
+                                     Dim Dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType().Name = "DialogForm")
+                                     If Dialog Is Nothing Then Return
+                                     Watcher.Stop()
+                                     Dim Tree As TreeView = Dialog.Controls.OfType(Of TreeView).Single()
+                                     If Folder IsNot Nothing Then Tree.GetType().GetProperty("SelectedPath").SetValue(Tree, Folder)
+                                     Dialog.Controls.OfType(Of Button).Single(Function(B) B.Text = If(Folder Is Nothing, "Cancel", "OK")).PerformClick()
+                                 End Sub
+        Watcher.Start()
+    End Sub
+
     Friend Function InExeFolder(ByVal Name As String) As String
         Return Path.Combine(ExeFolder, Name)
     End Function
