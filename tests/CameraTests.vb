@@ -32,10 +32,6 @@ Public Class CameraTests
         F.Get_CCD_Infor_Command.PerformClick()
     End Sub
 
-    Private Shared Function Log(ByVal F As Main_Form) As String
-        Return String.Join(vbLf, F.List1.Items.Cast(Of Object))
-    End Function
-
     Private Function Saved() As String()
         Return Directory.GetFiles(Folder).Select(Function(P) Path.GetFileName(P)).OrderBy(Function(N) N).ToArray()
     End Function

@@ -59,6 +59,11 @@ Friend Module FormRunner
         Watcher.Start()
     End Sub
 
+    ' The log list's lines, one string.
+    Friend Function Log(ByVal F As Main_Form) As String
+        Return String.Join(vbLf, F.List1.Items.Cast(Of Object))
+    End Function
+
     Friend Function InExeFolder(ByVal Name As String) As String
         Return Path.Combine(ExeFolder, Name)
     End Function

@@ -2,10 +2,6 @@
 ' points and whether it tracks.
 Public Class MountTests
 
-    Private Shared Function Log(ByVal F As Main_Form) As String
-        Return String.Join(vbLf, F.List1.Items.Cast(Of Object))
-    End Function
-
     ' Due south at 50 degrees from latitude 40 is on the celestial equator.
     <Fact>
     Public Sub GotoSlewsToTheWorkedOutPlaceThenStopsTracking()
