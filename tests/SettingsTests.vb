@@ -35,6 +35,17 @@ Public Class SettingsTests
         WithForm(Sub(F) Assert.Equal("M42", F.Target_Text.Text))
     End Sub
 
+    ' Fields after the end of a short file keep their defaults; closing still writes all 15.
+    <Fact>
+    Public Sub ShortFlatIniLoadsWhatItHolds()
+        File.WriteAllLines(InExeFolder("Flat.ini"), Fields.Take(3))
+        WithForm(Sub(F)
+                     Assert.Equal("NGC7000", F.Target_Text.Text)
+                     Assert.Equal("10", F.FlatNum_Text.Text)
+                 End Sub)
+        Assert.Equal(15, File.ReadAllLines(InExeFolder("Flat.ini")).Length)
+    End Sub
+
     <Fact>
     Public Sub MissingFlatIniKeepsTheDesignerDefaults()
         File.Delete(InExeFolder("Flat.ini"))
