@@ -23,8 +23,9 @@ Friend Module FormRunner
                                  End Try
                              End Sub)
         UI.SetApartmentState(ApartmentState.STA)
+        UI.IsBackground = True
         UI.Start()
-        UI.Join()
+        If Not UI.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("The window did not close: a dialog was left open?")
         If Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
     End Sub
 
