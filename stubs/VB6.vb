@@ -3,8 +3,14 @@
 Namespace Microsoft.VisualBasic.Compatibility.VB6
 
     Public Module Support
-        Private ReadOnly TwipsPerPixelX As Double = 1440 / Drawing.Graphics.FromHwnd(IntPtr.Zero).DpiX
-        Private ReadOnly TwipsPerPixelY As Double = 1440 / Drawing.Graphics.FromHwnd(IntPtr.Zero).DpiY
+        Private ReadOnly TwipsPerPixelX, TwipsPerPixelY As Double
+
+        Sub New()
+            Using Screen As Drawing.Graphics = Drawing.Graphics.FromHwnd(IntPtr.Zero)
+                TwipsPerPixelX = 1440 / Screen.DpiX
+                TwipsPerPixelY = 1440 / Screen.DpiY
+            End Using
+        End Sub
 
         Public Function PixelsToTwipsX(ByVal X As Double) As Double
             Return X * TwipsPerPixelX
