@@ -113,20 +113,22 @@ Partial Friend Class Main_Form
         Select Case Cap_SW_ComboBox.SelectedIndex
             Case 1
                 Camera = CreateObject("TheSkyX.ccdsoftCamera")
-                ' From here on, errors in this sub no longer stop it. Err has to be read straight
-                ' after each call that may fail.
+                ' Until the connection is checked, errors do not stop this sub. Err has to be read
+                ' straight after each call that may fail.
                 On Error Resume Next
                 Camera.Connect()
                 If Err.Number Then Write_Log("CCD连接失败，请检查!") : Star_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True : Me.Cursor = Cursors.Default : Exit Sub
             Case 0
                 Camera = CreateObject("MaxIm.CCDCamera")
 
-                Camera.LinkEnabled = True
                 On Error Resume Next
+                Camera.LinkEnabled = True
                 If Err.Number Then Write_Log("CCD连接失败，请检查!") : Star_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True : Me.Cursor = Cursors.Default : Exit Sub
                 Camera.DisableAutoShutdown = True
 
         End Select
+        ' From here on, an error ends the run at Start_Error.
+        On Error GoTo Start_Error
         Camera.BinX = Bin_Mode
         Camera.BinY = Bin_Mode
         'Check Filters
@@ -271,6 +273,8 @@ Partial Friend Class Main_Form
             Write_Log("测试CCD线性度完成，请把 线性度.txt 导入 Excel 中进行分析!")
         End If
         Exit Sub
+Start_Error:
+        Star_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True
         Me.Cursor = Cursors.Default
         Write_Log("启动CCD相机错误，请检查!")
         MsgBox("启动CCD相机错误，请检查!")

@@ -59,6 +59,22 @@ Public Class CameraTests
                  End Sub)
     End Sub
 
+    ' A failure during the run, here a test exposure that is not a number, ends it in the error
+    ' message.
+    <Fact>
+    Public Sub ExposureThatIsNotANumberEndsTheRunInTheErrorMessage()
+        WithForm(Sub(F)
+                     Connect(F, 1, 100000)
+                     Dim Boxes As List(Of String) = AnswerMessageBoxes(DialogResult.Cancel)
+                     F.TextBox_Exp1.Text = "abc"
+                     F.Star_Command.PerformClick()
+                     Assert.Equal({"启动CCD相机错误，请检查!"}, Boxes)
+                     Assert.EndsWith("启动CCD相机错误，请检查!", Log(F))
+                     Assert.True(F.Star_Command.Enabled)
+                 End Sub)
+        Assert.Empty(Saved())
+    End Sub
+
     <Fact>
     Public Sub PickingAFilterColoursTheListByItsName()
         WithForm(Sub(F)
