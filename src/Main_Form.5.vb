@@ -114,6 +114,7 @@ Partial Friend Class Main_Form
 						Take_Flat = False
 						Exit Function
 					End If
+					On Error GoTo 0
 				End If
 				Dim FileHandle2 As System.IO.FileInfo
 				FileHandle2 = New System.IO.FileInfo(LastImage)
