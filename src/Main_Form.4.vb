@@ -86,9 +86,8 @@ Partial Friend Class Main_Form
 		' The tiny offset keeps the slope from being exactly zero when both levels match, so the
 		' next division still works; equal exposure times still divide by zero.
 		ADU_Slope = (ADU_2 - ADU_1 + 0.00000001) / (Flat_Exp_Time_2 - Flat_Exp_Time_1)
-		' Equals the line's value at zero seconds only when exposure 2 is twice exposure 1, e.g. 1
-		' s -> 1100 and 2 s -> 1850 give 350.
-		ADU_Zero_Level = 2 * ADU_1 - ADU_2
+		' The line's value at zero seconds, e.g. 1 s -> 1100 and 2 s -> 1850 give 350.
+		ADU_Zero_Level = ADU_1 - ADU_Slope * Flat_Exp_Time_1
 		' Time to reach Flat_Value_Min, e.g. slope 750 and zero level 350 give (30000-350)/750 =
 		' 39.5 s for a 30000 target.
 		ADU_FTT_Min_D_Max = (Flat_Value_Min - ADU_Zero_Level) / ADU_Slope

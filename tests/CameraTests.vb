@@ -85,11 +85,13 @@ Public Class CameraTests
                  End Sub)
     End Sub
 
-    ' 100000 ADU a second reaches 22000 in 0.21 s.
-    <Theory, InlineData(0), InlineData(1)>
-    Public Sub FlatRunSavesFlatsDarkFlatsAndBiasFrames(ByVal Program As Integer)
+    ' 100000 ADU a second reaches 22000 in 0.21 s, whether the second test exposure is twice the
+    ' first or not.
+    <Theory, InlineData(0, "0.2"), InlineData(1, "0.3")>
+    Public Sub FlatRunSavesFlatsDarkFlatsAndBiasFrames(ByVal Program As Integer, ByVal SecondExposure As String)
         WithForm(Sub(F)
                      Connect(F, Program, 100000)
+                     F.TextBox_Exp2.Text = SecondExposure
                      F.CheckBox_Dark.Checked = True
                      F.Bias_Check.Checked = True
                      F.Star_Command.PerformClick()
