@@ -15,7 +15,7 @@ Module Module1
                 Exit Sub
             End If
         Else
-            If AnyForm.WindowState = System.Windows.Forms.FormWindowState.Normal Then
+            If AnyForm.WindowState = System.Windows.Forms.FormWindowState.Minimized Then
                 Exit Sub
             End If
         End If
