@@ -67,8 +67,8 @@ Partial Friend Class Main_Form
         TextBox_Exp2.Text = CStr(CDbl(Strings.Right(tline, Len(tline) - 14)))
 
 
-        cfgfile.Close()
 line_error:
+        cfgfile.Close()
         Exit Sub
     End Sub
 

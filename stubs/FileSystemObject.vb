@@ -21,10 +21,9 @@ Public Class FileSystemObject
     End Function
 
     ' IOMode 1 reads, 2 writes over the file, 8 appends to it. Another stream may write to the
-    ' same file meanwhile, as a log written from within a log call does, or Save_Config after
-    ' Load_cfg left its reader open on a short file.
+    ' same file meanwhile, as a log written from within a log call does.
     Public Function OpenTextFile(ByVal FileName As String, Optional ByVal IOMode As Integer = 1) As TextStream
-        If IOMode = 1 Then Return New TextStream(New StreamReader(New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)))
+        If IOMode = 1 Then Return New TextStream(New StreamReader(FileName))
         Return New TextStream(New StreamWriter(New FileStream(FileName, If(IOMode = 8, FileMode.Append, FileMode.Create), FileAccess.Write, FileShare.ReadWrite)))
     End Function
 
