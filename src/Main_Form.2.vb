@@ -196,10 +196,10 @@ Partial Friend Class Main_Form
             ' Read only here, so later edits to Path_Text take effect only after reconnecting.
             File_Path = Path_Text.Text '设置大图文件保存的路径
 
-            ' CShort rounds ties to even, so "2.5" gives 2 and "0.2" gives 0. Text outside
-            ' -32768..32767 throws into the Catch.
-            Flat_Number = CShort(Min_Exp_Time_Text.Text)
-            Flat_Dark_Number = CShort(Max_Exp_Time_Text.Text)
+            ' CShort rounds ties to even, so "2.5" gives 2. Text outside -32768..32767 throws
+            ' into the Catch.
+            Flat_Number = CShort(FlatNum_Text.Text)
+            Flat_Dark_Number = CShort(FlatNum_Text.Text)
 
             Star_Command.Enabled = True
 			Cap_SW_ComboBox.Enabled = True
