@@ -78,12 +78,12 @@ Partial Friend Class Main_Form
         ' Dark and bias runs reuse the flat count, so all three sets are the same size.
         Flat_Dark_Number = CShort(FlatNum_Text.Text)
         Min_Flat_Exp_Time = CDbl(Min_Exp_Time_Text.Text)
-        ' The progress total is the flat count times 3 when bias is checked, times 2 when only
-        ' dark is checked, otherwise the flat count alone.
-        If Bias_Check.CheckState Then
+        ' The progress total is the flat count times 3 when bias and dark are checked, times 2
+        ' when only one of them is, otherwise the flat count alone.
+        If Bias_Check.CheckState = CheckState.Checked And CheckBox_Dark.Checked Then
             All_Asked_Frame = CDbl(FlatNum_Text.Text) * 3
         Else
-            If CheckBox_Dark.Checked Then
+            If CheckBox_Dark.Checked Or Bias_Check.CheckState = CheckState.Checked Then
                 All_Asked_Frame = CDbl(FlatNum_Text.Text) * 2
             Else
                 All_Asked_Frame = CDbl(FlatNum_Text.Text)
