@@ -16,7 +16,7 @@ Partial Class Main_Form
         Me.FilterNum_Text = New System.Windows.Forms.TextBox
         Me.List1 = New System.Windows.Forms.ListBox
         Me.Stop_Command = New System.Windows.Forms.Button
-        Me.Star_Command = New System.Windows.Forms.Button
+        Me.Start_Command = New System.Windows.Forms.Button
         Me.Get_CCD_Infor_Command = New System.Windows.Forms.Button
         Me.Label9 = New System.Windows.Forms.Label
         Me.Label7 = New System.Windows.Forms.Label
@@ -205,19 +205,19 @@ Partial Class Main_Form
         Me.Stop_Command.Text = "停止"
         Me.Stop_Command.UseVisualStyleBackColor = False
         '
-        'Star_Command
+        'Start_Command
         '
-        Me.Star_Command.BackColor = System.Drawing.SystemColors.Control
-        Me.Star_Command.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Star_Command.Font = New System.Drawing.Font("宋体", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.Star_Command.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Star_Command.Location = New System.Drawing.Point(9, 436)
-        Me.Star_Command.Name = "Star_Command"
-        Me.Star_Command.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Star_Command.Size = New System.Drawing.Size(81, 33)
-        Me.Star_Command.TabIndex = 8
-        Me.Star_Command.Text = "开始拍摄"
-        Me.Star_Command.UseVisualStyleBackColor = False
+        Me.Start_Command.BackColor = System.Drawing.SystemColors.Control
+        Me.Start_Command.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Start_Command.Font = New System.Drawing.Font("宋体", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Start_Command.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Start_Command.Location = New System.Drawing.Point(9, 436)
+        Me.Start_Command.Name = "Start_Command"
+        Me.Start_Command.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Start_Command.Size = New System.Drawing.Size(81, 33)
+        Me.Start_Command.TabIndex = 8
+        Me.Start_Command.Text = "开始拍摄"
+        Me.Start_Command.UseVisualStyleBackColor = False
         '
         'Get_CCD_Infor_Command
         '
@@ -681,7 +681,7 @@ Partial Class Main_Form
         Me.Controls.Add(Me.FilterNum_Text)
         Me.Controls.Add(Me.List1)
         Me.Controls.Add(Me.Stop_Command)
-        Me.Controls.Add(Me.Star_Command)
+        Me.Controls.Add(Me.Start_Command)
         Me.Controls.Add(Me.Get_CCD_Infor_Command)
         Me.Controls.Add(Me.Label9)
         Me.Controls.Add(Me.Label7)

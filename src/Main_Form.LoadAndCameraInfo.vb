@@ -68,7 +68,7 @@ Partial Friend Class Main_Form
         Cap_SW_ComboBox.SelectedIndex = 0
 
 		List1.Items.Clear()
-		Star_Command.Enabled = False
+		Start_Command.Enabled = False
 		Stop_Command.Enabled = False
 		Filter_Combo.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
         ToolTip1.SetToolTip(ADU_Text, "一般建议22000; ICX694/814建议18000")
@@ -130,7 +130,7 @@ Partial Friend Class Main_Form
 		Dim SelectedHardware = Nothing
         Dim filter_connected As Boolean
         Try
-            Star_Command.Enabled = False
+            Start_Command.Enabled = False
 			Cap_SW_ComboBox.Enabled = False
             ProgressBar1.Minimum = 0
             ProgressBar1.Maximum = 100
@@ -201,7 +201,7 @@ Partial Friend Class Main_Form
             Flat_Number = CShort(FlatNum_Text.Text)
             Flat_Dark_Number = CShort(FlatNum_Text.Text)
 
-            Star_Command.Enabled = True
+            Start_Command.Enabled = True
 			Cap_SW_ComboBox.Enabled = True
         Catch Exp As Exception
 			' Re-enabled on failure too, so the user can pick the other program and retry.

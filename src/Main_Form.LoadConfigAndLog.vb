@@ -148,7 +148,7 @@ line_error:
 
     Private Sub Cap_SW_ComboBox_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cap_SW_ComboBox.SelectedIndexChanged
         ' Changing the capture software disables the start button.
-        Star_Command.Enabled = False
+        Start_Command.Enabled = False
     End Sub
 
     Private Sub Filter_Combo_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Filter_Combo.SelectedIndexChanged

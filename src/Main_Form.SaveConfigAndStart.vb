@@ -50,7 +50,7 @@ Partial Friend Class Main_Form
         List1.Items.Clear()
     End Sub
 
-    Private Sub Star_Command_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Star_Command.Click
+    Private Sub Start_Command_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Start_Command.Click
         Dim Camera As Object
         Dim CCD_Name As String
         Dim fso As Object
@@ -101,7 +101,7 @@ Partial Friend Class Main_Form
         End If
         Max_Flat_Exp_Time = CDbl(Max_Exp_Time_Text.Text)
         Flat_Value_Min = CDbl(ADU_Text.Text)
-        Star_Command.Enabled = False
+        Start_Command.Enabled = False
         Cap_SW_ComboBox.Enabled = False
         Stop_Command.Enabled = True
         List1.Focus()
@@ -117,13 +117,13 @@ Partial Friend Class Main_Form
                 ' straight after each call that may fail.
                 On Error Resume Next
                 Camera.Connect()
-                If Err.Number Then Write_Log("CCD连接失败，请检查!") : Star_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True : Me.Cursor = Cursors.Default : Exit Sub
+                If Err.Number Then Write_Log("CCD连接失败，请检查!") : Start_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True : Me.Cursor = Cursors.Default : Exit Sub
             Case 0
                 Camera = CreateObject("MaxIm.CCDCamera")
 
                 On Error Resume Next
                 Camera.LinkEnabled = True
-                If Err.Number Then Write_Log("CCD连接失败，请检查!") : Star_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True : Me.Cursor = Cursors.Default : Exit Sub
+                If Err.Number Then Write_Log("CCD连接失败，请检查!") : Start_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True : Me.Cursor = Cursors.Default : Exit Sub
                 Camera.DisableAutoShutdown = True
 
         End Select
@@ -173,7 +173,7 @@ Partial Friend Class Main_Form
                     Flat_Name = MsgBox("需要曝光 " & Flat_Exp_Time & "秒, 光源过强!" & VB.vbLf & VB.vbLf & "请降低光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
                 End If
                 If Flat_Name <> MsgBoxResult.Ok Then
-                    Star_Command.Enabled = True
+                    Start_Command.Enabled = True
                     Cap_SW_ComboBox.Enabled = True
                     Me.Cursor = Cursors.Default
                     Exit Sub
@@ -186,7 +186,7 @@ Partial Friend Class Main_Form
                     Flat_Name = MsgBox("需要曝光 " & Flat_Exp_Time & "秒, 光源过暗!" & VB.vbLf & VB.vbLf & "请增加光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
                 End If
                 If Flat_Name <> MsgBoxResult.Ok Then
-                    Star_Command.Enabled = True
+                    Start_Command.Enabled = True
                     Cap_SW_ComboBox.Enabled = True
                     Me.Cursor = Cursors.Default
                     Exit Sub
@@ -197,7 +197,7 @@ Partial Friend Class Main_Form
             End If
             If Exit_Start Then
                 Write_Log("拍摄平场任务终止!")
-                Star_Command.Enabled = True
+                Start_Command.Enabled = True
                 Cap_SW_ComboBox.Enabled = True
                 Me.Cursor = Cursors.Default
                 Exit Sub
@@ -225,7 +225,7 @@ Partial Friend Class Main_Form
                 Take_Flat(Camera, 0.0#, Filter_NumIndex, 0, Flat_Dark_Number, Cap_SW_ComboBox.SelectedIndex)
             End If
 
-            Star_Command.Enabled = True
+            Start_Command.Enabled = True
             Cap_SW_ComboBox.Enabled = True
             ' Exit_Start may have been set during Take_Flat, in which case no completion message
             ' is written.
@@ -266,7 +266,7 @@ Partial Friend Class Main_Form
                 End If
                 Application.DoEvents()
             Next Exp_Time
-            Star_Command.Enabled = True
+            Start_Command.Enabled = True
             Cap_SW_ComboBox.Enabled = True
             Me.Cursor = Cursors.Default
             Write_Log("")
@@ -274,7 +274,7 @@ Partial Friend Class Main_Form
         End If
         Exit Sub
 Start_Error:
-        Star_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True
+        Start_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True
         Me.Cursor = Cursors.Default
         Write_Log("启动CCD相机错误，请检查!")
         MsgBox("启动CCD相机错误，请检查!")

@@ -59,7 +59,7 @@ Partial Friend Class Main_Form
 				Else
 					Write_Log("拍摄平场任务终止!")
 				End If
-				Star_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True
+				Start_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True
 				Exit Function
 			End If
 			If Exp_Mode = 0 Then

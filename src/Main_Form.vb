@@ -39,7 +39,7 @@ Partial Friend Class Main_Form
     Public WithEvents FilterNum_Text As System.Windows.Forms.TextBox
     Public WithEvents List1 As System.Windows.Forms.ListBox
     Public WithEvents Stop_Command As System.Windows.Forms.Button
-    Public WithEvents Star_Command As System.Windows.Forms.Button
+    Public WithEvents Start_Command As System.Windows.Forms.Button
     Public WithEvents Get_CCD_Infor_Command As System.Windows.Forms.Button
     Public WithEvents Label9 As System.Windows.Forms.Label
     Public WithEvents Label7 As System.Windows.Forms.Label

@@ -43,7 +43,7 @@ Public Class CameraTests
                      Assert.Equal("Simulated CCD -20.00度", F.CCD_Label.Text)
                      Assert.Equal("Simulated filter wheel", F.FW_Label.Text)
                      Assert.Equal({"Red", "Green", "Blue", "Lum", "Ha", "OIII", "SI", "Clr"}, F.Filter_Combo.Items.Cast(Of Object).Select(Function(I) CStr(I).Trim()))
-                     Assert.True(F.Star_Command.Enabled)
+                     Assert.True(F.Start_Command.Enabled)
                  End Sub)
     End Sub
 
@@ -55,7 +55,7 @@ Public Class CameraTests
                      F.Get_CCD_Infor_Command.PerformClick()
                      Assert.Equal({"启动CCD相机错误，请检查!"}, Boxes)
                      Assert.Contains("启动CCD相机错误!", Log(F))
-                     Assert.False(F.Star_Command.Enabled)
+                     Assert.False(F.Start_Command.Enabled)
                  End Sub)
     End Sub
 
@@ -67,10 +67,10 @@ Public Class CameraTests
                      Connect(F, 1, 100000)
                      Dim Boxes As List(Of String) = AnswerMessageBoxes(DialogResult.Cancel)
                      F.TextBox_Exp1.Text = "abc"
-                     F.Star_Command.PerformClick()
+                     F.Start_Command.PerformClick()
                      Assert.Equal({"启动CCD相机错误，请检查!"}, Boxes)
                      Assert.EndsWith("启动CCD相机错误，请检查!", Log(F))
-                     Assert.True(F.Star_Command.Enabled)
+                     Assert.True(F.Start_Command.Enabled)
                  End Sub)
         Assert.Empty(Saved())
     End Sub
@@ -94,7 +94,7 @@ Public Class CameraTests
                      F.TextBox_Exp2.Text = SecondExposure
                      F.CheckBox_Dark.Checked = True
                      F.Bias_Check.Checked = True
-                     F.Star_Command.PerformClick()
+                     F.Start_Command.PerformClick()
                      Dim Names As String() = Saved()
                      Assert.Equal(6, Names.Length)
                      Assert.Matches("^Bias_Red_M31_0S_Bin1_-20\.00C_N1\.fit$", Names(0))
@@ -118,7 +118,7 @@ Public Class CameraTests
         WithForm(Sub(F)
                      Connect(F, Program, 30000)
                      F.Test_RadioButton.Checked = True
-                     F.Star_Command.PerformClick()
+                     F.Start_Command.PerformClick()
                      Assert.Contains("总共需要拍摄2张图像.", Log(F))
                      Assert.EndsWith("测试CCD线性度完成，请把 线性度.txt 导入 Excel 中进行分析!", Log(F))
                  End Sub)
@@ -136,10 +136,10 @@ Public Class CameraTests
                      AddHandler F.List1.SelectedIndexChanged, Sub()
                                                                   If CStr(F.List1.SelectedItem).Contains("第1张平场") Then F.Stop_Command.PerformClick()
                                                               End Sub
-                     F.Star_Command.PerformClick()
+                     F.Start_Command.PerformClick()
                      Assert.Contains("拍摄平场任务终止!", Log(F))
                      Assert.DoesNotContain("拍摄平场任务完成", Log(F))
-                     Assert.True(F.Star_Command.Enabled)
+                     Assert.True(F.Start_Command.Enabled)
                  End Sub)
         Assert.Single(Saved())
     End Sub
@@ -150,9 +150,9 @@ Public Class CameraTests
                      Connect(F, 0, 100000)
                      Dim Boxes As List(Of String) = AnswerMessageBoxes(DialogResult.OK)
                      F.Path_Text.Text = Folder & "missing/"
-                     F.Star_Command.PerformClick()
+                     F.Start_Command.PerformClick()
                      Assert.Equal({Folder & "missing/不存在，请重新设置平场文件路径!"}, Boxes)
-                     Assert.True(F.Star_Command.Enabled)
+                     Assert.True(F.Start_Command.Enabled)
                  End Sub)
         Assert.Empty(Saved())
     End Sub
@@ -163,12 +163,12 @@ Public Class CameraTests
         WithForm(Sub(F)
                      Connect(F, 1, 1000000)
                      Dim Boxes As List(Of String) = AnswerMessageBoxes(DialogResult.Cancel)
-                     F.Star_Command.PerformClick()
+                     F.Start_Command.PerformClick()
                      Assert.Single(Boxes)
                      Assert.StartsWith("Red 通道需要曝光 ", Boxes(0))
                      Assert.Contains("光源过强!", Boxes(0))
                      Assert.Contains("平场光源过亮, 请调整光源", Log(F))
-                     Assert.True(F.Star_Command.Enabled)
+                     Assert.True(F.Start_Command.Enabled)
                  End Sub)
         Assert.Empty(Saved())
     End Sub
@@ -184,7 +184,7 @@ Public Class CameraTests
                      AddHandler F.List1.SelectedIndexChanged, Sub()
                                                                   If CStr(F.List1.SelectedItem).Contains("平场光源过暗") Then Environment.SetEnvironmentVariable("CCD_FLAT_LIGHT_RATE", "100000")
                                                               End Sub
-                     F.Star_Command.PerformClick()
+                     F.Start_Command.PerformClick()
                      Assert.Single(Boxes)
                      Assert.Contains("光源过暗!", Boxes(0))
                      Assert.Matches("曝光时间有效 0\.2\d*秒", Log(F))
@@ -207,7 +207,7 @@ Public Class CameraTests
                          AnswerFolderDialog(Chosen)
                          F.Dir_Command.PerformClick()
                          Assert.Equal(Chosen & "\", F.Path_Text.Text)
-                         F.Star_Command.PerformClick()
+                         F.Start_Command.PerformClick()
                          Assert.EndsWith("拍摄平场任务完成，请检查照片质量!", Log(F))
                      End Sub)
             Assert.Equal(2, Directory.GetFiles(Chosen).Length)
