@@ -96,7 +96,7 @@ Partial Friend Class Main_Form
     ''' <summary>
     ''' FileSystemObject.FileExists is True only for files, not folders.
     ''' </summary>
-    Function IsExitAFile(ByRef filespec As String) 'Returns a True or False value 
+    Function FileExists(ByRef filespec As String) 'Returns a True or False value 
         Dim fst 'The variable to do the actual testing 
         Dim result 'Holds the value of the function as it's being done 
 

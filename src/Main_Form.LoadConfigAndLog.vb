@@ -13,7 +13,7 @@ Partial Friend Class Main_Form
 
         fso = CreateObject("Scripting.FileSystemObject")
         filename = My.Application.Info.DirectoryPath & "\" & "Flat.ini"
-        exist = IsExitAFile(filename)
+        exist = FileExists(filename)
 
         ' A missing Flat.ini leaves every control at its designer default.
         If Not exist Then
@@ -116,13 +116,13 @@ line_error:
         If Not exist Then fso.CreateFolder(My.Application.Info.DirectoryPath & "\" & Temp)
 
         Filename = My.Application.Info.DirectoryPath & "\" & "@平场拍摄操作记录" & ".log"
-        exist = IsExitAFile(Filename)
+        exist = FileExists(Filename)
         If Not exist Then
             tfile = fso.createtextfile(Filename)
             tfile.Close()
         End If
 
-        exist = IsExitAFile(Filename)
+        exist = FileExists(Filename)
         If Not exist Then
             tfile = fso.createtextfile(Filename)
             tfile.Close()
@@ -196,14 +196,14 @@ line_error:
         fso = CreateObject("Scripting.FileSystemObject")
 
         Filename = My.Application.Info.DirectoryPath & "\" & "线性度" & ".txt"
-        exist = IsExitAFile(Filename)
+        exist = FileExists(Filename)
 
         If Not exist Then
             tfile = fso.createtextfile(Filename)
             tfile.Close()
         End If
 
-        exist = IsExitAFile(Filename)
+        exist = FileExists(Filename)
         If Not exist Then
             tfile = fso.createtextfile(Filename)
             tfile.Close()

@@ -11,7 +11,7 @@ Partial Friend Class Main_Form
         Dim myFile As Object
         fso = CreateObject("Scripting.FileSystemObject")
         Dim myPath As String = My.Application.Info.DirectoryPath & "\Flat.ini"
-        If Not IsExitAFile(myPath) Then
+        If Not FileExists(myPath) Then
             myFile = fso.createtextfile(myPath)
             myFile.Close()
         End If

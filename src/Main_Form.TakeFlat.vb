@@ -104,7 +104,7 @@ Partial Friend Class Main_Form
 				LastImage = camera.LastImageFileName
 				' An old file with the target name is deleted first so MoveTo does not fail. If
 				' that delete fails, the whole run ends.
-				If IsExitAFile(FileName) Then
+				If FileExists(FileName) Then
 					Dim FileHandle As System.IO.FileInfo
 					FileHandle = New System.IO.FileInfo(FileName)
 					On Error Resume Next

@@ -214,7 +214,7 @@ Module Module1
     Public Function WriteLog(ByRef Text_Name As String, ByRef Log_Text As String) As Boolean
         Dim File_System_Renamed, file As Object 'Add 2005-11-15
         File_System_Renamed = CreateObject("Scripting.FileSystemObject")
-        If Not IsExitAFile(Text_Name) Then
+        If Not FileExists(Text_Name) Then
             file = File_System_Renamed.createtextfile(Text_Name)
             file.Close()
         End If
@@ -225,13 +225,13 @@ Module Module1
         file.Close()
     End Function
     '判断文件是否存在
-    Public Function IsExitAFile(ByRef filespec As Object) As Object
+    Public Function FileExists(ByRef filespec As Object) As Object
         Dim File_System As Object
         File_System = CreateObject("Scripting.FileSystemObject")
         If File_System.fileExists(filespec) Then
-            IsExitAFile = True
+            FileExists = True
         Else
-            IsExitAFile = False
+            FileExists = False
         End If
     End Function
     '功能：获取保存的这个望远镜的Error，包括赤纬的，赤经的
@@ -248,7 +248,7 @@ Module Module1
         Dim Fname As Object
         Fname = My.Application.Info.DirectoryPath + "/" + Err_Fname
         ' When the file is missing, New_Lat and New_Lon are left unchanged.
-        If Not (IsExitAFile(Fname)) Then
+        If Not (FileExists(Fname)) Then
             MsgBox(Fname & "不存在。" & Chr(10) & Chr(10) & "请检查，重新运行本程序!")
             Exit Sub
         Else
@@ -286,7 +286,7 @@ Module Module1
     '参数FileName已经组装好，包括完整的目录，否则会出错
     Public Function GetSizeofFile(ByRef FileName As Object) As Double
         Dim File_System_Renamed, file, Size As Object
-        If Not IsExitAFile(FileName) Then
+        If Not FileExists(FileName) Then
             GetSizeofFile = 0
             Exit Function
         Else
