@@ -3,14 +3,14 @@ Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class Main_Form
 	Inherits System.Windows.Forms.Form
 
-	Function ADU(ByRef cam As Object, ByRef exposureTime As Double, ByRef Filter_Renamed As Short, ByRef Property_Renamed As Short, ByRef Exp_Mode As Short) As Object
+	Function ADU(ByRef cam As Object, ByRef exposureTime As Double, ByRef Filter_Index As Short, ByRef Frame_Property As Short, ByRef Exp_Mode As Short) As Object
 		Dim FitsImgFullPath As Object
 		Dim OutputFile As Object
 		Dim Averg As Object
 		FitsImgFullPath = Path_Text.Text & "temp.fit"
 		OutputFile = CreateObject("Scripting.FileSystemObject")
 		If Exp_Mode = 0 Then
-			cam.Expose(exposureTime, Property_Renamed, Filter_Renamed)
+			cam.Expose(exposureTime, Frame_Property, Filter_Index)
 			' Polls once a second; DoEvents keeps the form responsive while waiting.
 			Do While Not cam.ImageReady
 				Sleep(1000)
@@ -27,7 +27,7 @@ Partial Friend Class Main_Form
 			cam.BinY = Bin_Mode
 			cam.SaveImagesWithUTC = True
 			cam.Frame = 4  '2=Bias  etc...
-			cam.FilterIndexZeroBased = Filter_Renamed
+			cam.FilterIndexZeroBased = Filter_Index
 			cam.ExposureTime = exposureTime
 			cam.ToNewWindow = False
 			cam.TakeImage()

@@ -212,15 +212,15 @@ Module Module1
     Public Is_Sort As Boolean
 
     Public Function WriteLog(ByRef Text_Name As String, ByRef Log_Text As String) As Boolean
-        Dim File_System_Renamed, file As Object 'Add 2005-11-15
-        File_System_Renamed = CreateObject("Scripting.FileSystemObject")
+        Dim File_System, file As Object 'Add 2005-11-15
+        File_System = CreateObject("Scripting.FileSystemObject")
         If Not FileExists(Text_Name) Then
-            file = File_System_Renamed.createtextfile(Text_Name)
+            file = File_System.createtextfile(Text_Name)
             file.Close()
         End If
         ' Mode 8 is ForAppending, so each call adds one line after the existing text. The file is
         ' created first because it does not exist yet on the first call.
-        file = File_System_Renamed.OpenTextFile(Text_Name, 8)
+        file = File_System.OpenTextFile(Text_Name, 8)
         file.WriteLine(Log_Text)
         file.Close()
     End Function
@@ -285,34 +285,34 @@ Module Module1
     '功能：获取参数 的长度来进行比较，方便的进行选择操作。但是应该注意该函数必须保证
     '参数FileName已经组装好，包括完整的目录，否则会出错
     Public Function GetSizeofFile(ByRef FileName As Object) As Double
-        Dim File_System_Renamed, file, Size As Object
+        Dim File_System, file, Size As Object
         If Not FileExists(FileName) Then
             GetSizeofFile = 0
             Exit Function
         Else
         End If
-        File_System_Renamed = CreateObject("Scripting.FileSystemObject")
-        file = File_System_Renamed.GetFile(FileName)
+        File_System = CreateObject("Scripting.FileSystemObject")
+        file = File_System.GetFile(FileName)
         Size = file.Size
         ' Size is returned in kilobytes, for example 2048 bytes gives 2. A missing file gives 0.
         GetSizeofFile = Size / 1024
     End Function
     Public Function Delete_File(ByRef FileName As String) As Boolean
-        Dim File_System_Renamed As Object
-        File_System_Renamed = CreateObject("Scripting.FileSystemObject")
+        Dim File_System As Object
+        File_System = CreateObject("Scripting.FileSystemObject")
         On Error GoTo ErrorHandle
-        File_System_Renamed.deletefile(FileName)
+        File_System.deletefile(FileName)
         Delete_File = True
         Exit Function
 ErrorHandle:
         Delete_File = False
     End Function
     Public Function Create_Folder(ByRef Path_Name As String) As Boolean
-        Dim File_System_Renamed As Object
-        File_System_Renamed = CreateObject("Scripting.FileSystemObject")
+        Dim File_System As Object
+        File_System = CreateObject("Scripting.FileSystemObject")
         On Error GoTo ErrorHandle
-        If Not File_System_Renamed.FolderExists(Path_Name) Then
-            File_System_Renamed.CreateFolder(Path_Name)
+        If Not File_System.FolderExists(Path_Name) Then
+            File_System.CreateFolder(Path_Name)
         End If
         Create_Folder = True
         Exit Function
@@ -413,9 +413,9 @@ ErrorHandle:
     Private Declare Function GdipGetImageHeight Lib "gdiplus" (ByVal image As Integer, ByRef Height As Integer) As GpStatus
     ''' <summary>
     ''' GDI+ is started and shut down on every call, and the image is drawn at its own pixel size
-    ''' with its top-left corner at mX, mY.
+    ''' with its top-left corner at X, Y.
     ''' </summary>
-    Public Sub PaintPng(ByVal sFileName As String, ByVal hdc As Integer, ByVal mX As Integer, ByVal mY_Renamed As Integer)
+    Public Sub PaintPng(ByVal sFileName As String, ByVal hdc As Integer, ByVal X As Integer, ByVal Y As Integer)
         GDI_Initialize()
         Dim imW, imH As Integer
         If GdipCreateFromHDC(hdc, gdip_Graphics) <> GpStatus.Ok Then
@@ -425,20 +425,20 @@ ErrorHandle:
             GdipLoadImageFromFile(StrConv(GetShortName(sFileName), VbStrConv.None), gdip_pngImage)
             GdipGetImageHeight(gdip_pngImage, imH)
             GdipGetImageWidth(gdip_pngImage, imW)
-            GdipDrawImageRect(gdip_Graphics, gdip_pngImage, mX, mY_Renamed, imW, imH)
+            GdipDrawImageRect(gdip_Graphics, gdip_pngImage, X, Y, imW, imH)
         End If
         GDI_Terminate()
     End Sub
     Private Sub GDI_Initialize()
-        Dim tt_Renamed As GdiplusStartupInput
+        Dim Startup_Input As GdiplusStartupInput
         ' GdiplusStartup requires GdiplusVersion to be 1; the other fields are left at 0.
-        tt_Renamed.GdiplusVersion = 1
+        Startup_Input.GdiplusVersion = 1
         ' The handles are reset so that GDI_Terminate receives 0 for anything that was not
         ' created.
         gdip_Graphics = 0
         gdip_pngImage = 0
         '初始化gdi+
-        If GdiplusStartup(gdip_Token, tt_Renamed, 0) <> GpStatus.Ok Then
+        If GdiplusStartup(gdip_Token, Startup_Input, 0) <> GpStatus.Ok Then
             Debug.Print("GDI初始失败！")
         End If
     End Sub
