@@ -16,9 +16,9 @@ Partial Friend Class Main_Form
 				Sleep(1000)
 				System.Windows.Forms.Application.DoEvents()
 			Loop 
-			Dim pCCDAutoSaveImage As Object
-			pCCDAutoSaveImage = cam.Document
-			Averg = pCCDAutoSaveImage.CalcAreaInfo(0, 0, pCCDAutoSaveImage.XSize - 1, pCCDAutoSaveImage.YSize - 1)(2)
+			Dim Document As Object
+			Document = cam.Document
+			Averg = Document.CalcAreaInfo(0, 0, Document.XSize - 1, Document.YSize - 1)(2)
 		Else
 			cam.Asynchronous = 1
 			cam.AutoSaveOn = 1
@@ -50,7 +50,7 @@ Partial Friend Class Main_Form
 	End Function
 	
 	Function Check_Flat_Time(ByRef cam As Object, ByRef Filter_To_Check As Short, ByRef Exp_Mode As Short) As Object
-		Dim ADU_FTT_Min_D_Max As Double
+		Dim Flat_Exp_Time As Double
 		Dim ADU_Slope As Double
 		
 		Dim Flat_Exp_Time_1 As Double
@@ -61,22 +61,22 @@ Partial Friend Class Main_Form
 		Dim ADU_2 As Object
 		Dim HasFilterWheel As Boolean
 		Dim Filter_Name As String
-		Dim Check_Linarity As Boolean
+		Dim Check_Linearity As Boolean
 		
 		' Non-numeric text fails the conversion here.
 		Flat_Exp_Time_1 = TextBox_Exp1.Text
 		Flat_Exp_Time_2 = TextBox_Exp2.Text
 		
-		Check_Linarity = False 'Check_Linarity = is used for customer service  first set FALSE
+		Check_Linearity = False 'Check_Linearity = is used for customer service  first set FALSE
 		' When True, the fixed test values replace both exposures.
-		If Check_Linarity = True Then
+		If Check_Linearity = True Then
 			ADU_1 = Flat1_Test_Value1
 		Else
 			ADU_1 = ADU(cam, Flat_Exp_Time_1, Filter_To_Check, 1, Exp_Mode)
 		End If
 		Application.DoEvents()
 		
-		If Check_Linarity = True Then
+		If Check_Linearity = True Then
 			ADU_2 = Flat1_Test_Value2
 		Else
 			ADU_2 = ADU(cam, Flat_Exp_Time_2, Filter_To_Check, 1, Exp_Mode)
@@ -90,7 +90,7 @@ Partial Friend Class Main_Form
 		ADU_Zero_Level = ADU_1 - ADU_Slope * Flat_Exp_Time_1
 		' Time to reach Flat_Value_Min, e.g. slope 750 and zero level 350 give (30000-350)/750 =
 		' 39.5 s for a 30000 target.
-		ADU_FTT_Min_D_Max = (Flat_Value_Min - ADU_Zero_Level) / ADU_Slope
+		Flat_Exp_Time = (Flat_Value_Min - ADU_Zero_Level) / ADU_Slope
 		
 		If Exp_Mode = 0 Then
 			HasFilterWheel = cam.HasFilterWheel
@@ -118,21 +118,21 @@ Partial Friend Class Main_Form
 		End If
 		
 		' Returns the raw time unless the valid branch replaces it with a 3-decimal string.
-		Check_Flat_Time = ADU_FTT_Min_D_Max
+		Check_Flat_Time = Flat_Exp_Time
 		
 		Call Write_Log("  Check_Flat_Exp_Time = " & Check_Flat_Time)
 		Call Write_Log("")
 		' Bounds are strict, so a time or ADU_2 exactly at a limit logs no verdict.
-		If (ADU_FTT_Min_D_Max > Min_Flat_Exp_Time And ADU_FTT_Min_D_Max < Max_Flat_Exp_Time) And ADU_2 < Flat_Value_Max Then
-			Check_Flat_Time = FormatNumber(ADU_FTT_Min_D_Max, 3)
-			Call Write_Log("曝光时间有效 " & FormatNumber(ADU_FTT_Min_D_Max, 3) & "秒")
+		If (Flat_Exp_Time > Min_Flat_Exp_Time And Flat_Exp_Time < Max_Flat_Exp_Time) And ADU_2 < Flat_Value_Max Then
+			Check_Flat_Time = FormatNumber(Flat_Exp_Time, 3)
+			Call Write_Log("曝光时间有效 " & FormatNumber(Flat_Exp_Time, 3) & "秒")
 		End If
 		
-		If ADU_FTT_Min_D_Max < Min_Flat_Exp_Time Or ADU_2 > Flat_Value_Max Then
+		If Flat_Exp_Time < Min_Flat_Exp_Time Or ADU_2 > Flat_Value_Max Then
 			Call Write_Log("平场光源过亮, 请调整光源")
 		End If
 		
-		If ADU_FTT_Min_D_Max > Max_Flat_Exp_Time Then
+		If Flat_Exp_Time > Max_Flat_Exp_Time Then
 			Call Write_Log("平场光源过暗, 请调整光源")
 		End If
 		

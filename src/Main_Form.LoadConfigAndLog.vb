@@ -74,7 +74,7 @@ line_error:
 
     Private Sub TXT_Image_Click()
         Dim filename As String
-        Dim fline As Object
+        Dim Script_Shell As Object
         filename = My.Application.Info.DirectoryPath & "\" & "日志.txt"
         ' On a failure, the success message and Notepad are both skipped.
         On Error GoTo line_error
@@ -88,8 +88,8 @@ line_error:
         FileClose(2)
 
         MsgBox("导出日志文件成功!", MsgBoxStyle.OkOnly)
-        fline = CreateObject("wscript.shell")
-        fline.Run("notepad " & filename, 1, False)
+        Script_Shell = CreateObject("wscript.shell")
+        Script_Shell.Run("notepad " & filename, 1, False)
 
 line_error:
         Exit Sub

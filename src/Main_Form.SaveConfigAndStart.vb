@@ -58,8 +58,8 @@ Partial Friend Class Main_Form
         Dim Is_Filter As Boolean
         Dim Filter_NumIndex As Short
         Dim Flag As Short
-        Dim Flat_Name As Short
-        Dim old_Value As Double
+        Dim Answer As Short
+        Dim ADU_Value As Double
         Dim Exp_Time As Double
         Dim All_Asked_Frame As Double
 
@@ -168,11 +168,11 @@ Partial Friend Class Main_Form
             ' after the light has been dimmed; Cancel restores the controls and leaves.
             If Flat_Exp_Time < Min_Flat_Exp_Time Then
                 If (Is_Filter = True) Then
-                    Flat_Name = MsgBox(CCD_Name & " 通道需要曝光 " & Flat_Exp_Time & "秒, 光源过强!" & VB.vbLf & VB.vbLf & "请降低光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
+                    Answer = MsgBox(CCD_Name & " 通道需要曝光 " & Flat_Exp_Time & "秒, 光源过强!" & VB.vbLf & VB.vbLf & "请降低光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
                 Else
-                    Flat_Name = MsgBox("需要曝光 " & Flat_Exp_Time & "秒, 光源过强!" & VB.vbLf & VB.vbLf & "请降低光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
+                    Answer = MsgBox("需要曝光 " & Flat_Exp_Time & "秒, 光源过强!" & VB.vbLf & VB.vbLf & "请降低光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
                 End If
-                If Flat_Name <> MsgBoxResult.Ok Then
+                If Answer <> MsgBoxResult.Ok Then
                     Start_Command.Enabled = True
                     Cap_SW_ComboBox.Enabled = True
                     Me.Cursor = Cursors.Default
@@ -181,11 +181,11 @@ Partial Friend Class Main_Form
             End If
             If Flat_Exp_Time > Max_Flat_Exp_Time Then
                 If (Is_Filter = True) Then
-                    Flat_Name = MsgBox(CCD_Name & " 通道需要曝光 " & Flat_Exp_Time & "秒, 光源过暗!" & VB.vbLf & VB.vbLf & "请增加光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
+                    Answer = MsgBox(CCD_Name & " 通道需要曝光 " & Flat_Exp_Time & "秒, 光源过暗!" & VB.vbLf & VB.vbLf & "请增加光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
                 Else
-                    Flat_Name = MsgBox("需要曝光 " & Flat_Exp_Time & "秒, 光源过暗!" & VB.vbLf & VB.vbLf & "请增加光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
+                    Answer = MsgBox("需要曝光 " & Flat_Exp_Time & "秒, 光源过暗!" & VB.vbLf & VB.vbLf & "请增加光源亮度，完成后请按<确认>，退出程序 请按<取消>", MsgBoxStyle.OkCancel + MsgBoxStyle.SystemModal, "CCD自动拍摄平场工具")
                 End If
-                If Flat_Name <> MsgBoxResult.Ok Then
+                If Answer <> MsgBoxResult.Ok Then
                     Start_Command.Enabled = True
                     Cap_SW_ComboBox.Enabled = True
                     Me.Cursor = Cursors.Default
@@ -256,9 +256,9 @@ Partial Friend Class Main_Form
             ' Max_Test_Exp_Time. A value below 1 takes no frames.
             For Exp_Time = 1 To Max_Test_Exp_Time
                 If Not Exit_Start Then
-                    old_Value = ADU(Camera, Exp_Time, Filter_NumIndex, Flat, Cap_SW_ComboBox.SelectedIndex)
-                    Write_Log("  " & Exp_Time & "        " & FormatNumber(old_Value, 0))
-                    Write_Linear_File(Exp_Time & " " & FormatNumber(old_Value, 0))
+                    ADU_Value = ADU(Camera, Exp_Time, Filter_NumIndex, Flat, Cap_SW_ComboBox.SelectedIndex)
+                    Write_Log("  " & Exp_Time & "        " & FormatNumber(ADU_Value, 0))
+                    Write_Linear_File(Exp_Time & " " & FormatNumber(ADU_Value, 0))
                     ProgressBar1.Value = Exp_Time
                     Label_Progress.Text = FormatNumber(ProgressBar1.Value / ProgressBar1.Maximum * 100, 1) & "%"
                 Else

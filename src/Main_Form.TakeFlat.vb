@@ -4,8 +4,8 @@ Partial Friend Class Main_Form
 	Function Take_Flat(ByRef camera As Object, ByRef FlatTime As Double, ByRef FlatFilter As Short, ByRef F_Property As Short, ByRef Number As Short, ByRef Exp_Mode As Short)
 		Dim FSO As Object, FileName As String
 		Dim Targetobj As String
-		Dim TotalSpace As Object
-		Dim AvSpace As Double
+		Dim Uniformity As Object
+		Dim Average_ADU As Double
 		Dim Filter As String
 		Dim TempObj As Object
 		FSO = CreateObject("Scripting.FileSystemObject")
@@ -70,13 +70,13 @@ Partial Friend Class Main_Form
 					Sleep(1000)
 					System.Windows.Forms.Application.DoEvents()
 				Loop
-				AvSpace = FormatNumber(camera.Document.CalcAreaInfo(0, 0, camera.Document.XSize - 1, camera.Document.YSize - 1)(2), 0)
+				Average_ADU = FormatNumber(camera.Document.CalcAreaInfo(0, 0, camera.Document.XSize - 1, camera.Document.YSize - 1)(2), 0)
 				''计算图像均匀度
 				Xel = camera.Document.CalcAreaInfo(0, 0, camera.Document.XSize - 1, camera.Document.YSize - 1)(0)
 				AreaSD = camera.Document.CalcAreaInfo(0, 0, camera.Document.XSize - 1, camera.Document.YSize - 1)(1)
 				' Element 1 of CalcAreaInfo divided by element 0, as a percentage: 250 / 10000
 				' gives 2.5.
-				TotalSpace = FormatNumber((AreaSD / Xel) * 100, 1)
+				Uniformity = FormatNumber((AreaSD / Xel) * 100, 1)
 				Flag_ImageOK = camera.SaveImage(FileName)
 			Else
 				camera.Asynchronous = 1
@@ -124,7 +124,7 @@ Partial Friend Class Main_Form
 				TempObj.Path = FileName
 				TempObj.Visible = False
 				TempObj.Open()
-				AvSpace = TempObj.averagePixelValue
+				Average_ADU = TempObj.averagePixelValue
 				TempObj.Close()
 				Flag_ImageOK = True
 			End If
@@ -147,9 +147,9 @@ Partial Friend Class Main_Form
 					Write_Log("第" & i & "张平场 " & FileName & " 拍摄成功!")
 				End If
 				If Exp_Mode = 0 Then
-					Write_Log("ADU = " & FormatNumber(AvSpace, 2) & " ; 文件大小 = " & GetSizeofFile(FileName) & " ; 均匀度 = " & TotalSpace & "%")
+					Write_Log("ADU = " & FormatNumber(Average_ADU, 2) & " ; 文件大小 = " & GetSizeofFile(FileName) & " ; 均匀度 = " & Uniformity & "%")
 				Else
-					Write_Log("ADU = " & FormatNumber(AvSpace, 2) & " ; 文件大小 = " & GetSizeofFile(FileName))
+					Write_Log("ADU = " & FormatNumber(Average_ADU, 2) & " ; 文件大小 = " & GetSizeofFile(FileName))
 				End If
 			Else
 				Write_Log(FileName & "平场拍摄失败,拍摄失败!")
