@@ -5,9 +5,9 @@ Module Module1
 
     'INI文件中用于存储最近一次保存的Form标题和Position信息的路径
     Public Sub WriteFormSize2(ByRef AnyForm As System.Windows.Forms.Form, ByRef lpApplicationName As String, ByRef IsUnload As Boolean) '2007-6-28增加一个参数，用于区分是mdiForm自动保存还是手动保存
-        Dim ErrorFile As String : Dim Fname As Short
+        Dim IniFile As String
         Dim UseName As String : Dim Value As String
-        Dim b() As String
+        Dim Fields() As String
 
         '首先判断窗体的状态，如果是最小状态，则不保存
         If IsUnload Then
@@ -24,34 +24,34 @@ Module Module1
         ' Settings live in "<assembly name>.INI" in the program folder, with lpApplicationName as
         ' the section and the form's Name as the key, so two forms with the same Name share one
         ' entry.
-        ErrorFile = My.Application.Info.DirectoryPath + "\" + My.Application.Info.AssemblyName + ".INI"
-        ReDim b(6) '2006.11.17增加save Space空间，2007，6，7 应该是6行信息
-        b(0) = VB6.PixelsToTwipsY(AnyForm.Top) & "," '2006.11.17增加save Space空间
-        b(1) = VB6.PixelsToTwipsX(AnyForm.Left) & "," '2006.11.17增加save Space空间
-        b(2) = VB6.PixelsToTwipsY(AnyForm.Height) & "," '2006.11.17增加save Space空间
-        b(3) = VB6.PixelsToTwipsX(AnyForm.Width) '2006.11.17增加save Space空间
+        IniFile = My.Application.Info.DirectoryPath + "\" + My.Application.Info.AssemblyName + ".INI"
+        ReDim Fields(6) '2006.11.17增加save Space空间，2007，6，7 应该是6行信息
+        Fields(0) = VB6.PixelsToTwipsY(AnyForm.Top) & "," '2006.11.17增加save Space空间
+        Fields(1) = VB6.PixelsToTwipsX(AnyForm.Left) & "," '2006.11.17增加save Space空间
+        Fields(2) = VB6.PixelsToTwipsY(AnyForm.Height) & "," '2006.11.17增加save Space空间
+        Fields(3) = VB6.PixelsToTwipsX(AnyForm.Width) '2006.11.17增加save Space空间
         ' Stored as "Top,Left,Height,Width" in twips, for example "1500,3000,6000,9000";
         ' AdjustFormSizeAsLast2 reads the fields back in exactly this order.
-        Value = b(0) + b(1) + b(2) + b(3)
-        Fname = WritePrivateProfileString(lpApplicationName, UseName, Value, ErrorFile)
+        Value = Fields(0) + Fields(1) + Fields(2) + Fields(3)
+        WritePrivateProfileString(lpApplicationName, UseName, Value, IniFile)
     End Sub
     'INI文件中的信息来设置Form标题和Position信息的路径
     Public Sub AdjustFormSizeAsLast2(ByRef AnyForm As System.Windows.Forms.Form, ByRef lpApplicationName As String)
-        Dim b As Short : Dim nCount As Integer
-        Dim ErrorFile As String : Dim Value As String
+        Dim Copied As Short : Dim nCount As Integer
+        Dim IniFile As String : Dim Value As String
         Dim ReturnedString As New VB6.FixedLengthString(128) : Dim Values As Single
         Dim tmp As Object : Dim i As Short
         Dim SubName As String
 
         SubName = AnyForm.Name
-        ErrorFile = My.Application.Info.DirectoryPath + "\" + My.Application.Info.AssemblyName + ".INI"
+        IniFile = My.Application.Info.DirectoryPath + "\" + My.Application.Info.AssemblyName + ".INI"
         ' The return value is the number of characters copied into the 128-character buffer; 0
         ' means the key is missing or empty, and the form is then centred instead.
-        b = GetPrivateProfileString(lpApplicationName, SubName, "", ReturnedString.Value, 128, ErrorFile)
-        If b = 0 Then
+        Copied = GetPrivateProfileString(lpApplicationName, SubName, "", ReturnedString.Value, 128, IniFile)
+        If Copied = 0 Then
             MoveFormToCenter(AnyForm)
         Else
-            Value = Left(ReturnedString.Value, b)
+            Value = Left(ReturnedString.Value, Copied)
             i = 0
             nCount = 1
             ' Exactly four fields are read. nCount is advanced by ParseStringX, so the fields must
@@ -255,14 +255,14 @@ Module Module1
         End If
         Dim Error_File As Object
         Error_File = File_System.OpenTextFile(Fname)
-        Dim File_System_ObjectTemp As Object
-        File_System_ObjectTemp = Error_File.ReadLine
-        Index = InStr(1, File_System_ObjectTemp, "=", CompareMethod.Text)
-        Latitude_Err = CDbl(Right(File_System_ObjectTemp, Len(File_System_ObjectTemp) - Index))
-        Dim File_System_ObjectTemp2 As Object
-        File_System_ObjectTemp2 = Error_File.ReadLine
-        Index = InStr(1, File_System_ObjectTemp2, "=", CompareMethod.Text)
-        Longitude_Err = CDbl(Right(File_System_ObjectTemp2, Len(File_System_ObjectTemp2) - Index))
+        Dim Lat_Line As Object
+        Lat_Line = Error_File.ReadLine
+        Index = InStr(1, Lat_Line, "=", CompareMethod.Text)
+        Latitude_Err = CDbl(Right(Lat_Line, Len(Lat_Line) - Index))
+        Dim Lon_Line As Object
+        Lon_Line = Error_File.ReadLine
+        Index = InStr(1, Lon_Line, "=", CompareMethod.Text)
+        Longitude_Err = CDbl(Right(Lon_Line, Len(Lon_Line) - Index))
         Error_File.Close()
         ' For example, Latitude 40.0 with Latitude_Err 0.2 gives New_Lat 39.8.
         New_Lat = Latitude - Latitude_Err
