@@ -9,7 +9,7 @@ Partial Friend Class Main_Form
 		Dim Averg As Object
 		FitsImgFullPath = Path_Text.Text & "temp.fit"
 		OutputFile = CreateObject("Scripting.FileSystemObject")
-		If Exp_Mode = 0 Then
+		If Exp_Mode = Mode_Maxim Then
 			cam.Expose(exposureTime, Frame_Property, Filter_Index)
 			' Polls once a second; DoEvents keeps the form responsive while waiting.
 			Do While Not cam.ImageReady
@@ -26,7 +26,7 @@ Partial Friend Class Main_Form
 			cam.BinX = Bin_Mode
 			cam.BinY = Bin_Mode
 			cam.SaveImagesWithUTC = True
-			cam.Frame = 4  '2=Bias  etc...
+			cam.Frame = Sky_Flat
 			cam.FilterIndexZeroBased = Filter_Index
 			cam.ExposureTime = exposureTime
 			cam.ToNewWindow = False
@@ -72,14 +72,14 @@ Partial Friend Class Main_Form
 		If Check_Linearity = True Then
 			ADU_1 = Flat1_Test_Value1
 		Else
-			ADU_1 = ADU(cam, Flat_Exp_Time_1, Filter_To_Check, 1, Exp_Mode)
+			ADU_1 = ADU(cam, Flat_Exp_Time_1, Filter_To_Check, Flat, Exp_Mode)
 		End If
 		Application.DoEvents()
 		
 		If Check_Linearity = True Then
 			ADU_2 = Flat1_Test_Value2
 		Else
-			ADU_2 = ADU(cam, Flat_Exp_Time_2, Filter_To_Check, 1, Exp_Mode)
+			ADU_2 = ADU(cam, Flat_Exp_Time_2, Filter_To_Check, Flat, Exp_Mode)
 		End If
 		Application.DoEvents()
 		
@@ -92,13 +92,13 @@ Partial Friend Class Main_Form
 		' 39.5 s for a 30000 target.
 		Flat_Exp_Time = (Flat_Value_Min - ADU_Zero_Level) / ADU_Slope
 		
-		If Exp_Mode = 0 Then
+		If Exp_Mode = Mode_Maxim Then
 			HasFilterWheel = cam.HasFilterWheel
 		Else
 			HasFilterWheel = cam.filterWheelIsConnected
 		End If
 		If HasFilterWheel Then
-			If Exp_Mode = 0 Then
+			If Exp_Mode = Mode_Maxim Then
 				Filter_Name = cam.FilterNames(Filter_To_Check)
 			Else
 				Filter_Name = cam.szFilterName(Filter_To_Check)

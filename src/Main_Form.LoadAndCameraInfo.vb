@@ -65,7 +65,7 @@ Partial Friend Class Main_Form
         Cap_SW_ComboBox.Items.Clear()
         Cap_SW_ComboBox.Items.Add(" Maxim DL")
         Cap_SW_ComboBox.Items.Add("   SkyX")
-        Cap_SW_ComboBox.SelectedIndex = 0
+        Cap_SW_ComboBox.SelectedIndex = Mode_Maxim
 
 		List1.Items.Clear()
 		Start_Command.Enabled = False
@@ -139,14 +139,14 @@ Partial Friend Class Main_Form
 			
 			Write_Log("正在连接相机...")
 			Select Case Cap_SW_ComboBox.SelectedIndex
-                Case 1
+                Case Mode_SkyX
                     camera1 = CreateObject("TheSkyX.ccdsoftCamera")
                     camera1.Connect()
 
                     SelectedHardware = CreateObject("TheSkyX.SelectedHardware")
                     ' Two decimals, e.g. -20.456 shows as "-20.46".
                     CCD_Label.Text = SelectedHardware.cameraModel & " " & FormatNumber(camera1.Temperature, 2) & "度"
-                Case 0
+                Case Mode_Maxim
                     camera1 = CreateObject("MaxIm.CCDCamera")
                     camera1.LinkEnabled = True
                     camera1.DisableAutoShutdown = True
@@ -157,7 +157,7 @@ Partial Friend Class Main_Form
 
 			' The two programs name filter-wheel members differently, so every camera1 call below
 			' branches on the same index.
-			If (Cap_SW_ComboBox.SelectedIndex = 0) Then
+			If (Cap_SW_ComboBox.SelectedIndex = Mode_Maxim) Then
                 filter_connected = camera1.HasFilterWheel
             Else
                 filter_connected = camera1.filterWheelIsConnected
@@ -166,7 +166,7 @@ Partial Friend Class Main_Form
             If (filter_connected = True) Then
 				Filter_Combo.Enabled = True
 				Write_Log("启动滤镜轮成功!")
-				If (Cap_SW_ComboBox.SelectedIndex = 0) Then
+				If (Cap_SW_ComboBox.SelectedIndex = Mode_Maxim) Then
                     FW_Label.Text = camera1.FilterWheelName
                 Else
                     FW_Label.Text = SelectedHardware.filterWheelModel
@@ -177,7 +177,7 @@ Partial Friend Class Main_Form
 				Total_Filter = CShort(FilterNum_Text.Text)
                 Dim Num_Filter As Short
                 For Num_Filter = 0 To Total_Filter - 1
-                    If (Cap_SW_ComboBox.SelectedIndex = 0) Then
+                    If (Cap_SW_ComboBox.SelectedIndex = Mode_Maxim) Then
                         Filter_Combo.Items.Add("  " & camera1.FilterNames(Num_Filter))
                     Else
                         Filter_Combo.Items.Add("  " & camera1.szFilterName(Num_Filter))

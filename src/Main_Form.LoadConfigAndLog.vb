@@ -12,7 +12,7 @@ Partial Friend Class Main_Form
         Dim tline As Object
 
         fso = CreateObject("Scripting.FileSystemObject")
-        filename = My.Application.Info.DirectoryPath & "\" & "Flat.ini"
+        filename = My.Application.Info.DirectoryPath & "\" & Flatfile_Name
         exist = FileExists(filename)
 
         ' A missing Flat.ini leaves every control at its designer default.
@@ -115,7 +115,7 @@ line_error:
         exist = fso.FolderExists(My.Application.Info.DirectoryPath & "\" & Temp)
         If Not exist Then fso.CreateFolder(My.Application.Info.DirectoryPath & "\" & Temp)
 
-        Filename = My.Application.Info.DirectoryPath & "\" & "@平场拍摄操作记录" & ".log"
+        Filename = My.Application.Info.DirectoryPath & "\" & Log_Fname
         exist = FileExists(Filename)
         If Not exist Then
             tfile = fso.createtextfile(Filename)
@@ -195,7 +195,7 @@ line_error:
 
         fso = CreateObject("Scripting.FileSystemObject")
 
-        Filename = My.Application.Info.DirectoryPath & "\" & "线性度" & ".txt"
+        Filename = My.Application.Info.DirectoryPath & "\" & Linear_FileName
         exist = FileExists(Filename)
 
         If Not exist Then

@@ -10,7 +10,7 @@ Partial Friend Class Main_Form
         Dim fso As Object
         Dim myFile As Object
         fso = CreateObject("Scripting.FileSystemObject")
-        Dim myPath As String = My.Application.Info.DirectoryPath & "\Flat.ini"
+        Dim myPath As String = My.Application.Info.DirectoryPath & "\" & Flatfile_Name
         If Not FileExists(myPath) Then
             myFile = fso.createtextfile(myPath)
             myFile.Close()
@@ -94,8 +94,8 @@ Partial Friend Class Main_Form
         ProgressBar1.Value = 0
         Label_Progress.Text = "0.0%"
 
-        If Min_Flat_Exp_Time < 0 Then
-            MsgBox("最短曝光时间设置错误,必须 > " & 0.0# & "秒, 请重新输入!")
+        If Min_Flat_Exp_Time < Default_Min_Exptime Then
+            MsgBox("最短曝光时间设置错误,必须 > " & Default_Min_Exptime & "秒, 请重新输入!")
             Min_Exp_Time_Text.Focus()
             Exit Sub
         End If
@@ -111,14 +111,14 @@ Partial Friend Class Main_Form
         Me.Cursor = Cursors.WaitCursor
         'Connect the CCD software for Max
         Select Case Cap_SW_ComboBox.SelectedIndex
-            Case 1
+            Case Mode_SkyX
                 Camera = CreateObject("TheSkyX.ccdsoftCamera")
                 ' Until the connection is checked, errors do not stop this sub. Err has to be read
                 ' straight after each call that may fail.
                 On Error Resume Next
                 Camera.Connect()
                 If Err.Number Then Write_Log("CCD连接失败，请检查!") : Start_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True : Me.Cursor = Cursors.Default : Exit Sub
-            Case 0
+            Case Mode_Maxim
                 Camera = CreateObject("MaxIm.CCDCamera")
 
                 On Error Resume Next
@@ -144,14 +144,14 @@ Partial Friend Class Main_Form
         End If
         ' Index 0 is MaxIm and index 1 is TheSkyX. The two expose the filter wheel under different
         ' member names.
-        If Cap_SW_ComboBox.SelectedIndex = 0 Then
+        If Cap_SW_ComboBox.SelectedIndex = Mode_Maxim Then
             Is_Filter = Camera.HasFilterWheel
         Else
             Is_Filter = Camera.filterWheelIsConnected
         End If
 
         If Is_Filter Then
-            If Cap_SW_ComboBox.SelectedIndex = 0 Then
+            If Cap_SW_ComboBox.SelectedIndex = Mode_Maxim Then
                 CCD_Name = Camera.FilterNames(Filter_NumIndex)  '获得滤镜通道名称
             Else
                 CCD_Name = Camera.szFilterName(Filter_NumIndex)
@@ -212,17 +212,17 @@ Partial Friend Class Main_Form
         End If
         If Flat_RadioButton.Checked Then
             ' The Flat constant (1) is the frame-type argument for light frames. Dark and bias
-            ' runs pass 0, and bias also passes a 0 s exposure.
+            ' runs pass Dark (0), and bias also passes a 0 s exposure.
             Take_Flat(Camera, Flat_Exp_Time, Filter_NumIndex, Flat, Flat_Number, Cap_SW_ComboBox.SelectedIndex)
             If CheckBox_Dark.Checked Then
                 Write_Log("")
                 Write_Log("拍摄暗平场......")
-                Take_Flat(Camera, Flat_Exp_Time, Filter_NumIndex, 0, Flat_Dark_Number, Cap_SW_ComboBox.SelectedIndex)
+                Take_Flat(Camera, Flat_Exp_Time, Filter_NumIndex, Dark, Flat_Dark_Number, Cap_SW_ComboBox.SelectedIndex)
             End If
             If Bias_Check.CheckState = CheckState.Checked Then
                 Write_Log("")
                 Write_Log("拍摄偏置场......")
-                Take_Flat(Camera, 0.0#, Filter_NumIndex, 0, Flat_Dark_Number, Cap_SW_ComboBox.SelectedIndex)
+                Take_Flat(Camera, 0.0#, Filter_NumIndex, Dark, Flat_Dark_Number, Cap_SW_ComboBox.SelectedIndex)
             End If
 
             Start_Command.Enabled = True

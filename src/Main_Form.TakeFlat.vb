@@ -18,19 +18,19 @@ Partial Friend Class Main_Form
 		''拍摄平场
 		Targetobj = Target_Text.Text
 		Filter = ""
-		If Exp_Mode = 0 Then
+		If Exp_Mode = Mode_Maxim Then
 			FilterWheelPresent = camera.HasFilterWheel
 		Else
 			FilterWheelPresent = camera.filterWheelIsConnected
 		End If
 		If FilterWheelPresent = True Then
-			If Exp_Mode = 0 Then
+			If Exp_Mode = Mode_Maxim Then
 				Filter = camera.FilterNames(FlatFilter)
 			Else
 				Filter = camera.szFilterName(FlatFilter)
 			End If
 		End If
-		If F_Property = 0 Then
+		If F_Property = Dark Then
 			If FlatTime <> 0 Then
 				' Zero exposure marks a bias frame, any other time a dark.
 				Filter = "Dark_" & Filter & "_"
@@ -38,7 +38,7 @@ Partial Friend Class Main_Form
 				Filter = "Bias_" & Filter & "_"
 			End If
 		End If
-		If F_Property = 1 Then
+		If F_Property = Flat Then
 			Filter = "Flat_" & Filter & "_"
 		End If
 		For i = 1 To Number
@@ -50,7 +50,7 @@ Partial Friend Class Main_Form
 			' is finished and saved first.
 			If Exit_Start = True Then
 				Take_Flat = 0
-				If F_Property = 0 Then
+				If F_Property = Dark Then
 					If FlatTime <> 0 Then
 						Write_Log("拍摄暗平场任务终止!")
 					Else
@@ -62,7 +62,7 @@ Partial Friend Class Main_Form
 				Start_Command.Enabled = True : Cap_SW_ComboBox.Enabled = True
 				Exit Function
 			End If
-			If Exp_Mode = 0 Then
+			If Exp_Mode = Mode_Maxim Then
 				camera.Expose(FlatTime, F_Property, FlatFilter)
 				Do While Not camera.ImageReady
 					' Polling once a second with DoEvents keeps the form responsive, so the stop
@@ -83,16 +83,16 @@ Partial Friend Class Main_Form
 				camera.AutoSaveOn = 1
 				camera.ImageReduction = 0
 				camera.SaveImagesWithUTC = True
-				If F_Property = 0 Then
+				If F_Property = Dark Then
 					If FlatTime <> 0 Then
 						' The frame type follows the same dark, bias and flat rule as the file
 						' name prefix.
-						camera.Frame = 3
+						camera.Frame = Sky_Dark
 					Else
-						camera.Frame = 2
+						camera.Frame = Sky_Bias
 					End If
 				Else
-					camera.Frame = 4
+					camera.Frame = Sky_Flat
 				End If
 				camera.FilterIndexZeroBased = FlatFilter : camera.ExposureTime = FlatTime
 				camera.ToNewWindow = False
@@ -137,7 +137,7 @@ Partial Friend Class Main_Form
 				End If
 				Me.Label_Progress.Text = FormatNumber(((ProgressBar1.Value / ProgressBar1.Maximum) * 100), 1) & "%"
 				System.Windows.Forms.Application.DoEvents()
-				If F_Property = 0 Then
+				If F_Property = Dark Then
 					If FlatTime <> 0 Then
 						Write_Log("第" & i & "张暗平场" & FileName & "拍摄成功!")
 					Else
@@ -146,7 +146,7 @@ Partial Friend Class Main_Form
 				Else
 					Write_Log("第" & i & "张平场 " & FileName & " 拍摄成功!")
 				End If
-				If Exp_Mode = 0 Then
+				If Exp_Mode = Mode_Maxim Then
 					Write_Log("ADU = " & FormatNumber(Average_ADU, 2) & " ; 文件大小 = " & GetSizeofFile(FileName) & " ; 均匀度 = " & Uniformity & "%")
 				Else
 					Write_Log("ADU = " & FormatNumber(Average_ADU, 2) & " ; 文件大小 = " & GetSizeofFile(FileName))
