@@ -5,10 +5,8 @@ Partial Friend Class Main_Form
 
 	Function ADU(ByRef cam As Object, ByRef exposureTime As Double, ByRef Filter_Index As Short, ByRef Frame_Property As Short, ByRef Exp_Mode As Short) As Object
 		Dim FitsImgFullPath As Object
-		Dim OutputFile As Object
 		Dim Averg As Object
 		FitsImgFullPath = Path_Text.Text & "temp.fit"
-		OutputFile = CreateObject("Scripting.FileSystemObject")
 		If Exp_Mode = Mode_Maxim Then
 			cam.Expose(exposureTime, Frame_Property, Filter_Index)
 			' Polls once a second; DoEvents keeps the form responsive while waiting.

@@ -133,7 +133,7 @@ Partial Friend Class Main_Form
         Camera.BinY = Bin_Mode
         'Check Filters
         Flag = -1
-        Filter_NumIndex = CShort(Filter_Combo.SelectedIndex)
+        Filter_NumIndex = Filter_Combo.SelectedIndex
         Write_Log("")
         Write_Log("-------------" & Now & "------------")
         Write_Log("")
