@@ -34,9 +34,9 @@ Partial Class Main_Form
             StarChart.UpdateSolarSystem()
 
             '跳转赤道仪
-            Dim pos_AltAz As Object = Utils.ConvertAzAltToRADec(CDbl(Text_AZ_1st.Text), CDbl(Text_Alt_1st.Text))
+            Dim pos_RaDec As Object = Utils.ConvertAzAltToRADec(CDbl(Text_AZ_1st.Text), CDbl(Text_Alt_1st.Text))
             ' Late-bound result with index 0 as RA and index 1 as Dec.
-            Dim Tele_RA0 As Double = pos_AltAz(0), Tele_DEC0 As Double = pos_AltAz(1)
+            Dim Tele_RA0 As Double = pos_RaDec(0), Tele_DEC0 As Double = pos_RaDec(1)
 
             RASCOMTele.SlewToRaDec(Tele_RA0, Tele_DEC0, "")
             Write_Log("赤道仪GOTO到目标位置成功!")
