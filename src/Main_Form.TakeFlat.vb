@@ -2,13 +2,12 @@ Partial Friend Class Main_Form
 	Inherits System.Windows.Forms.Form
 	''开始拍摄平场
 	Function Take_Flat(ByRef camera As Object, ByRef FlatTime As Double, ByRef FlatFilter As Short, ByRef F_Property As Short, ByRef Number As Short, ByRef Exp_Mode As Short)
-		Dim FSO As Object, FileName As String
+		Dim FileName As String
 		Dim Targetobj As String
 		Dim Uniformity As Object
 		Dim Average_ADU As Double
 		Dim Filter As String
-		Dim TempObj As Object
-		FSO = CreateObject("Scripting.FileSystemObject")
+		Dim Saved_Image As Object
 		Dim FilterWheelPresent As Boolean
 		Dim i As Object
 		Dim Flag_ImageOK As Boolean
@@ -119,13 +118,13 @@ Partial Friend Class Main_Form
 				Dim FileHandle2 As System.IO.FileInfo
 				FileHandle2 = New System.IO.FileInfo(LastImage)
 				FileHandle2.MoveTo(FileName)
-				TempObj = CreateObject("TheSkyX.ccdsoftImage")
-				TempObj.Close()
-				TempObj.Path = FileName
-				TempObj.Visible = False
-				TempObj.Open()
-				Average_ADU = TempObj.averagePixelValue
-				TempObj.Close()
+				Saved_Image = CreateObject("TheSkyX.ccdsoftImage")
+				Saved_Image.Close()
+				Saved_Image.Path = FileName
+				Saved_Image.Visible = False
+				Saved_Image.Open()
+				Average_ADU = Saved_Image.averagePixelValue
+				Saved_Image.Close()
 				Flag_ImageOK = True
 			End If
 			If Flag_ImageOK = True Then
